@@ -1,0 +1,141 @@
+Option Compare Text
+Imports System.IO
+Imports System.Security
+Imports System.Security.Permissions
+Imports System.Security.AccessControl
+Imports Microsoft.Win32.Registry
+Module Module3
+    Dim di As DirectoryInfo
+    Dim dirpath As String
+    Dim diar1 As FileInfo()
+    Dim diar2 As Integer
+    Dim dra As FileInfo
+    Dim files As New List(Of String)
+    Dim filePath As String
+    Dim file As String
+    Dim link As String
+    Dim filename As String
+    Dim path1 As String
+    Dim oldfilename As String
+    Dim foundlist As New List(Of String)
+    Dim Getargument As String
+    Dim destination As String
+    Dim GetTargetpath As String
+    Dim getstartin As String
+    Dim getcomments As String
+    Dim errorcount As String
+    Public Sub shortcutcleaner()
+        ' Numbering in foundlist restarts at 1 on each run.
+        errorcount = 0
+        dirpath = Environment.GetEnvironmentVariable("appdata") & "\Microsoft\Internet Explorer\Quick Launch\"
+        func1()
+        dirpath = Environment.GetEnvironmentVariable("userprofile") & "\desktop\"
+        func1()
+        dirpath = Environment.GetEnvironmentVariable("public") & "\desktop\"
+        func1()
+        dirpath = Environment.GetEnvironmentVariable("programdata") & "\Microsoft\Windows\Start Menu\"
+        func1()
+        dirpath = Environment.GetEnvironmentVariable("programdata") & "\Microsoft\Windows\Start Menu\"
+        func1()
+        dirpath = Environment.GetEnvironmentVariable("programdata") & "\Start Menu\"
+        func1()
+        dirpath = Environment.GetEnvironmentVariable("appdata") & "\Microsoft\Windows\Start Menu\Programs\"
+        func1()
+        ' The tick is shown only after every folder has been scanned; failing to set it is
+        ' ignored.
+        Try
+            Dialog1.PictureBox4.Image = My.Resources.tick  'tick icon
+        Catch ex As Exception
+        End Try
+    End Sub
+    Public Function func1()
+        Try
+            Dim di1 As New DirectoryInfo(dirpath)
+            oldfilename = "*.lnk"
+            ' AllDirectories also takes shortcuts in subfolders.
+            diar1 = di1.GetFiles(oldfilename, SearchOption.AllDirectories)
+            diar2 = diar1.Length
+        Catch ex As Exception
+        End Try
+        Try
+            If diar2 > 0 Then
+                For Each dra In diar1
+                    filePath = dra.DirectoryName
+                    filename = dra.FullName
+                    path1 = dra.DirectoryName & "\"
+                    files.Add(dra.FullName)
+                    GetTarget(filename)
+                Next
+            End If
+        Catch ex As Exception
+        End Try
+    End Function
+    Public Function GetTarget(ByVal strPath As String) As String
+        'This function returns the target path of the link
+
+        On Error GoTo err_GetTarget
+
+        Dim linkTarget As String = ""
+        Dim commandline As String
+        Dim oShell As Object
+        Dim oShortcut As Object
+
+        oShell = CreateObject("WScript.Shell")
+        oShortcut = oShell.CreateShortcut(strPath)
+
+        linkTarget = oShortcut.TargetPath
+        GetTargetpath = oShortcut.TargetPath
+        commandline = oShortcut.arguments
+        getstartin = oShortcut.WorkingDirectory
+        getcomments = oShortcut.Description
+        find()
+
+        oShortcut = Nothing
+        oShell = Nothing
+
+        Return linkTarget
+
+err_GetTarget:
+        Return "Error occured."
+    End Function
+    ''' <summary>
+    ''' Reads the shared filename field, not a parameter, so it must run while func1 still holds the
+    ''' shortcut it passed to GetTarget.
+    ''' </summary>
+    Public Function find()
+        link = filename
+        Try
+            Dim sh As Object = CreateObject("Wscript.Shell")
+            Dim gl = sh.CreateShortcut(link)
+            ' Or evaluates all three checks; a match on any one clears the arguments.
+            If gl.arguments.contains("www") Or gl.arguments.contains("http") Or gl.arguments.contains(".com") Then
+                Createlnk()
+                ' errorcount is a String, so this adds as a number: "0" + 1 gives 1, and the first
+                ' entry reads "1. <arguments> - Deleted".
+                errorcount = errorcount + 1
+                foundlist.Add(errorcount + ". " + gl.arguments + " - Deleted")
+            End If
+            gl = Nothing
+
+        Catch ex As Exception
+
+        End Try
+    End Function
+    ''' <summary>
+    ''' Writes back the TargetPath saved by GetTarget for this same file, so GetTarget must have run
+    ''' first; only the arguments are cleared.
+    ''' </summary>
+    Public Function Createlnk()
+        Try
+            Dim WshShell As Object
+            Dim objshortcut As Object
+            WshShell = CreateObject("WScript.Shell")
+            objshortcut = WshShell.CreateShortcut(filename)
+            objshortcut.TargetPath = GetTargetpath
+            objshortcut.arguments = Nothing
+            objshortcut.Save()
+        Catch ex As Exception
+
+        End Try
+    End Function
+End Module
