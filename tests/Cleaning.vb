@@ -1,0 +1,34 @@
+Imports System.IO
+
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the cleaning as the program does: Form1 shown, its button clicked. Every click also runs the
+''' shortcut job, so the folders it reads always point under a new temporary folder.
+''' </summary>
+Module Cleaning
+    ' Module1 reads HomeDrive once, when it is first used.
+    ReadOnly Property HomeDrive As String = NewFolder()
+
+    Function NewFolder() As String
+        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        Directory.CreateDirectory(path)
+        Return path
+    End Function
+
+    ''' <summary>Points appdata, userprofile, public and programdata at folders under a new one, which it returns.</summary>
+    Function PointFolders() As String
+        Environment.SetEnvironmentVariable("HomeDrive", HomeDrive)
+        Dim root = NewFolder()
+        For Each name In {"appdata", "userprofile", "public", "programdata"}
+            Environment.SetEnvironmentVariable(name, Path.Combine(root, name))
+        Next
+        Return root
+    End Function
+
+    Sub ClickClean()
+        Dim form = Global.WindowsApplication1.My.MyProject.Forms.Form1
+        form.Show()
+        form.Button1.PerformClick()
+    End Sub
+End Module
