@@ -11,9 +11,9 @@ Module Cleaning
     ReadOnly Property HomeDrive As String = NewFolder()
 
     Function NewFolder() As String
-        Dim path = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
-        Directory.CreateDirectory(path)
-        Return path
+        Dim folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(folder)
+        Return folder
     End Function
 
     ''' <summary>Points appdata, userprofile, public and programdata at folders under a new one, which it returns.</summary>
