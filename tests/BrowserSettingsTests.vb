@@ -1,6 +1,5 @@
 Imports System.IO
 Imports Microsoft.Win32
-Imports WindowsApplication1
 Imports Xunit
 
 Public Class BrowserSettingsTests

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports WindowsApplication1
 Imports Xunit
 
 Public Class ShortcutTests
