@@ -23,8 +23,9 @@ Public Class BrowserSettingsTests
             End Using
         Next
         Dim chrome = HomeDrive & "\Program Files\Google\Chrome\Application\chrome.exe"
-        Directory.CreateDirectory(Path.Combine(HomeDrive, "Program Files", "Google", "Chrome", "Application"))
-        File.WriteAllText(Path.Combine(HomeDrive, "Program Files", "Google", "Chrome", "Application", "chrome.exe"), "")
+        Dim chromeFolder = Path.Combine(HomeDrive, "Program Files", "Google", "Chrome", "Application")
+        Directory.CreateDirectory(chromeFolder)
+        File.WriteAllText(Path.Combine(chromeFolder, "chrome.exe"), "")
 
         ClickClean()
 
