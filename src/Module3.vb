@@ -56,6 +56,8 @@ Module Module3
             diar1 = di1.GetFiles(oldfilename, SearchOption.AllDirectories)
             diar2 = diar1.Length
         Catch ex As Exception
+            ' A missing folder has no shortcuts; the previous folder's are not checked again.
+            diar2 = 0
         End Try
         Try
             If diar2 > 0 Then
@@ -135,7 +137,8 @@ err_GetTarget:
             objshortcut.arguments = Nothing
             objshortcut.Save()
         Catch ex As Exception
-
+            ' find counts and lists only a shortcut that was saved.
+            Throw
         End Try
     End Function
 End Module

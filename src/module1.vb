@@ -3,18 +3,18 @@ Option Explicit On
 Module Module1
     Dim path1 As String
     ''' <summary>
-    ''' If HomeDrive is unset, the concatenation treats Nothing as an empty string, and the path
+    ''' If SystemDrive is unset, the concatenation treats Nothing as an empty string, and the path
     ''' becomes rooted at the current drive.
     ''' </summary>
-    Private IEpath As String = (Environment.GetEnvironmentVariable("HomeDrive") & "\program files\Internet Explorer\iexplore.exe")
-    Private gcpath As String = (Environment.GetEnvironmentVariable("HomeDrive") & "\Program Files\Google\Chrome\Application\chrome.exe")
-    Private FFpath As String = (Environment.GetEnvironmentVariable("HomeDrive") & "\Program Files\Mozilla Firefox\firefox.exe")
+    Private IEpath As String = (Environment.GetEnvironmentVariable("SystemDrive") & "\program files\Internet Explorer\iexplore.exe")
+    Private gcpath As String = (Environment.GetEnvironmentVariable("SystemDrive") & "\Program Files\Google\Chrome\Application\chrome.exe")
+    Private FFpath As String = (Environment.GetEnvironmentVariable("SystemDrive") & "\Program Files\Mozilla Firefox\firefox.exe")
     ''' <summary>
     ''' The (x86) paths are the fallbacks used when the 64-bit location has no executable.
     ''' </summary>
-    Private IEpath86 As String = (Environment.GetEnvironmentVariable("HomeDrive") & "\program files (x86)\Internet Explorer\iexplore.exe")
-    Private gcpath86 As String = (Environment.GetEnvironmentVariable("HomeDrive") & "\Program Files (x86)\Google\Chrome\Application\chrome.exe")
-    Private FFpath86 As String = (Environment.GetEnvironmentVariable("HomeDrive") & "\Program Files (x86)\Mozilla Firefox\firefox.exe")
+    Private IEpath86 As String = (Environment.GetEnvironmentVariable("SystemDrive") & "\program files (x86)\Internet Explorer\iexplore.exe")
+    Private gcpath86 As String = (Environment.GetEnvironmentVariable("SystemDrive") & "\Program Files (x86)\Google\Chrome\Application\chrome.exe")
+    Private FFpath86 As String = (Environment.GetEnvironmentVariable("SystemDrive") & "\Program Files (x86)\Mozilla Firefox\firefox.exe")
 
     ''' <summary>
     ''' The counters are declared as String but hold numbers. Each "+ 1" converts the text to a
@@ -125,16 +125,19 @@ Module Module1
         End Try
         Try
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Internet Explorer\SearchScopes\{67C334C0-408D-4E6D-B5A7-0ADD6AFFA252}", "OSDFileURL", "http://www.iegallery.com/en-us/AddOns/DownloadAddOn?resourceId=813")
+            makecount = makecount + 1
         Catch ex As Exception
 
         End Try
         Try
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Internet Explorer\SearchScopes\{67C334C0-408D-4E6D-B5A7-0ADD6AFFA252}", "ShowSearchSuggestions", 1, Microsoft.Win32.RegistryValueKind.DWord)
+            makecount = makecount + 1
         Catch ex As Exception
 
         End Try
         Try
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Internet Explorer\SearchScopes\{67C334C0-408D-4E6D-B5A7-0ADD6AFFA252}", "SuggestionsURL", "http://clients5.google.com/complete/search?q={searchTerms}&client=ie8&mw={ie:maxWidth}&sh={ie:sectionHeight}&rh={ie:rowHeight}&inputencoding={inputEncoding}&outputencoding={outputEncoding}")
+            makecount = makecount + 1
         Catch ex As Exception
 
         End Try
@@ -304,14 +307,16 @@ Module Module1
 
         End Try
         Try
-            ' Only the 64-bit path is tested. If it is missing, the x86 path is written without
-            ' checking that it exists, so the command is set even when neither file is present.
+            ' The 64-bit path is tested first, then the x86 one. A browser found in neither gets
+            ' no command.
             If My.Computer.FileSystem.FileExists(IEpath) Then
                 ' path1 is one shared module field. Each of the three browser blocks overwrites it
                 ' before use, so the blocks must each assign it first.
                 path1 = IEpath
-            Else
+            ElseIf My.Computer.FileSystem.FileExists(IEpath86) Then
                 path1 = IEpath86
+            Else
+                Exit Try
             End If
             ' An empty value name sets the key's default value, which holds the launch command.
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\Iexplore.exe\shell\open\command", "", path1)
@@ -323,8 +328,10 @@ Module Module1
         Try
             If My.Computer.FileSystem.FileExists(gcpath) Then
                 path1 = gcpath
-            Else
+            ElseIf My.Computer.FileSystem.FileExists(gcpath86) Then
                 path1 = gcpath86
+            Else
+                Exit Try
             End If
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\Google Chrome\shell\open\command", "", path1)
             makecount = makecount + 1
@@ -335,8 +342,10 @@ Module Module1
         Try
             If My.Computer.FileSystem.FileExists(FFpath) Then
                 path1 = FFpath
-            Else
+            ElseIf My.Computer.FileSystem.FileExists(FFpath86) Then
                 path1 = FFpath86
+            Else
+                Exit Try
             End If
             My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\FIREFOX.EXE\shell\open\command", "", path1)
             makecount = makecount + 1

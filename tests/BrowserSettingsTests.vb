@@ -22,10 +22,12 @@ Public Class BrowserSettingsTests
                 main.SetValue("Start Page", "http://start.example")
             End Using
         Next
-        Dim chrome = HomeDrive & "\Program Files\Google\Chrome\Application\chrome.exe"
-        Dim chromeFolder = Path.Combine(HomeDrive, "Program Files", "Google", "Chrome", "Application")
-        Directory.CreateDirectory(chromeFolder)
-        File.WriteAllText(Path.Combine(chromeFolder, "chrome.exe"), "")
+        Dim chrome = SystemDrive & "\Program Files\Google\Chrome\Application\chrome.exe"
+        Dim ie86 = SystemDrive & "\program files (x86)\Internet Explorer\iexplore.exe"
+        For Each browser In {chrome, ie86}
+            Directory.CreateDirectory(Path.GetDirectoryName(browser.Replace("\", "/")))
+            File.WriteAllText(browser.Replace("\", "/"), "")
+        Next
 
         ClickClean()
 
@@ -46,7 +48,7 @@ Public Class BrowserSettingsTests
         Next
         Using clients = Registry.LocalMachine.OpenSubKey("SOFTWARE\Clients\StartMenuInternet")
             Assert.Equal(chrome, clients.OpenSubKey("Google Chrome\shell\open\command").GetValue(""))
-            Assert.Equal(HomeDrive & "\program files (x86)\Internet Explorer\iexplore.exe", clients.OpenSubKey("Iexplore.exe\shell\open\command").GetValue(""))
+            Assert.Equal(ie86, clients.OpenSubKey("Iexplore.exe\shell\open\command").GetValue(""))
         End Using
         Assert.False(Global.WindowsApplication1.My.MyProject.Forms.Form1.TopMost)
         Assert.NotNull(Global.WindowsApplication1.My.MyProject.Forms.Dialog1.PictureBox1.Image)

@@ -7,8 +7,8 @@ Imports System.IO
 ''' shortcut job, so the folders it reads always point under a new temporary folder.
 ''' </summary>
 Module Cleaning
-    ' Module1 reads HomeDrive once, when it is first used.
-    ReadOnly Property HomeDrive As String = NewFolder()
+    ' Module1 reads SystemDrive once, when it is first used.
+    ReadOnly Property SystemDrive As String = NewFolder()
 
     Function NewFolder() As String
         Dim folder = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
@@ -18,7 +18,8 @@ Module Cleaning
 
     ''' <summary>Points appdata, userprofile, public and programdata at folders under a new one, which it returns.</summary>
     Function PointFolders() As String
-        Environment.SetEnvironmentVariable("HomeDrive", HomeDrive)
+        Environment.SetEnvironmentVariable("SystemDrive", SystemDrive)
+        Environment.SetEnvironmentVariable("HomeDrive", NewFolder())
         Dim root = NewFolder()
         For Each name In {"appdata", "userprofile", "public", "programdata"}
             Environment.SetEnvironmentVariable(name, Path.Combine(root, name))
