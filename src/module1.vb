@@ -23,12 +23,12 @@ Module Module1
     Public delcount As String
     Public makecount As String
     ''' <summary>
-    ''' Dialog1 always shows the tick once function1 returns, because function1 swallows every
-    ''' exception. The tick does not mean every write succeeded.
+    ''' Dialog1 always shows the tick once resetbrowsersettings returns, because resetbrowsersettings
+    ''' swallows every exception. The tick does not mean every write succeeded.
     ''' </summary>
     Public Sub registrycleaner()
         Form1.TopMost = False
-        function1()
+        resetbrowsersettings()
         Dialog1.PictureBox1.Image = My.Resources.tick
     End Sub
     ''' <summary>
@@ -36,7 +36,7 @@ Module Module1
     ''' for HKEY_LOCAL_MACHINE, never stops the later steps. A failure shows up only as a lower
     ''' delcount or makecount. The function never sets a return value.
     ''' </summary>
-    Private Function function1()
+    Private Function resetbrowsersettings()
         ' Reset on every run, so the counts reflect only this pass.
         delcount = 0
         makecount = 0
