@@ -88,11 +88,8 @@ Module Module1
         End Try
         Try
             ' This is a one-element array holding a single zero byte, written as REG_BINARY.
-            Dim bytes As Byte() = New Byte(0) {}
-            bytes(0) = 0
-
-            Dim Time As Byte() = bytes
-            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Internet Explorer\SearchScopes", "UpgradeTime", Time, Microsoft.Win32.RegistryValueKind.Binary)
+            Dim bytes As Byte() = {0}
+            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Internet Explorer\SearchScopes", "UpgradeTime", bytes, Microsoft.Win32.RegistryValueKind.Binary)
             makecount = makecount + 1
         Catch ex As Exception
 
@@ -187,11 +184,8 @@ Module Module1
 
         End Try
         Try
-            Dim bytes As Byte() = New Byte(0) {}
-            bytes(0) = 0
-
-            Dim Time As Byte() = bytes
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Internet Explorer\SearchScopes", "UpgradeTime", Time, Microsoft.Win32.RegistryValueKind.Binary)
+            Dim bytes As Byte() = {0}
+            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Internet Explorer\SearchScopes", "UpgradeTime", bytes, Microsoft.Win32.RegistryValueKind.Binary)
             makecount = makecount + 1
         Catch ex As Exception
 
