@@ -7,9 +7,9 @@ Imports Microsoft.Win32.Registry
 Module Module3
     Dim di As DirectoryInfo
     Dim dirpath As String
-    Dim diar1 As FileInfo()
-    Dim diar2 As Integer
-    Dim dra As FileInfo
+    Dim lnkfiles As FileInfo()
+    Dim lnkcount As Integer
+    Dim lnkfile As FileInfo
     Dim files As New List(Of String)
     Dim filePath As String
     Dim file As String
@@ -28,19 +28,19 @@ Module Module3
         ' Numbering in foundlist restarts at 1 on each run.
         errorcount = 0
         dirpath = Environment.GetEnvironmentVariable("appdata") & "\Microsoft\Internet Explorer\Quick Launch\"
-        func1()
+        cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("userprofile") & "\desktop\"
-        func1()
+        cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("public") & "\desktop\"
-        func1()
+        cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("programdata") & "\Microsoft\Windows\Start Menu\"
-        func1()
+        cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("programdata") & "\Microsoft\Windows\Start Menu\"
-        func1()
+        cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("programdata") & "\Start Menu\"
-        func1()
+        cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("appdata") & "\Microsoft\Windows\Start Menu\Programs\"
-        func1()
+        cleanfolder()
         ' The tick is shown only after every folder has been scanned; failing to set it is
         ' ignored.
         Try
@@ -48,24 +48,24 @@ Module Module3
         Catch ex As Exception
         End Try
     End Sub
-    Public Function func1()
+    Public Function cleanfolder()
         Try
-            Dim di1 As New DirectoryInfo(dirpath)
+            Dim folder As New DirectoryInfo(dirpath)
             oldfilename = "*.lnk"
             ' AllDirectories also takes shortcuts in subfolders.
-            diar1 = di1.GetFiles(oldfilename, SearchOption.AllDirectories)
-            diar2 = diar1.Length
+            lnkfiles = folder.GetFiles(oldfilename, SearchOption.AllDirectories)
+            lnkcount = lnkfiles.Length
         Catch ex As Exception
             ' A missing folder has no shortcuts; the previous folder's are not checked again.
-            diar2 = 0
+            lnkcount = 0
         End Try
         Try
-            If diar2 > 0 Then
-                For Each dra In diar1
-                    filePath = dra.DirectoryName
-                    filename = dra.FullName
-                    path1 = dra.DirectoryName & "\"
-                    files.Add(dra.FullName)
+            If lnkcount > 0 Then
+                For Each lnkfile In lnkfiles
+                    filePath = lnkfile.DirectoryName
+                    filename = lnkfile.FullName
+                    path1 = lnkfile.DirectoryName & "\"
+                    files.Add(lnkfile.FullName)
                     GetTarget(filename)
                 Next
             End If
@@ -101,8 +101,8 @@ err_GetTarget:
         Return "Error occured."
     End Function
     ''' <summary>
-    ''' Reads the shared filename field, not a parameter, so it must run while func1 still holds the
-    ''' shortcut it passed to GetTarget.
+    ''' Reads the shared filename field, not a parameter, so it must run while cleanfolder still holds
+    ''' the shortcut it passed to GetTarget.
     ''' </summary>
     Public Function find()
         link = filename
