@@ -16,17 +16,17 @@ Module Module3
     Dim link As String
     Dim filename As String
     Dim path1 As String
-    Dim oldfilename As String
+    Dim searchpattern As String
     Dim foundlist As New List(Of String)
     Dim Getargument As String
     Dim destination As String
     Dim GetTargetpath As String
     Dim getstartin As String
     Dim getcomments As String
-    Dim errorcount As String
+    Dim foundcount As String
     Public Sub shortcutcleaner()
         ' Numbering in foundlist restarts at 1 on each run.
-        errorcount = 0
+        foundcount = 0
         dirpath = Environment.GetEnvironmentVariable("appdata") & "\Microsoft\Internet Explorer\Quick Launch\"
         cleanfolder()
         dirpath = Environment.GetEnvironmentVariable("userprofile") & "\desktop\"
@@ -51,9 +51,9 @@ Module Module3
     Public Function cleanfolder()
         Try
             Dim folder As New DirectoryInfo(dirpath)
-            oldfilename = "*.lnk"
+            searchpattern = "*.lnk"
             ' AllDirectories also takes shortcuts in subfolders.
-            lnkfiles = folder.GetFiles(oldfilename, SearchOption.AllDirectories)
+            lnkfiles = folder.GetFiles(searchpattern, SearchOption.AllDirectories)
             lnkcount = lnkfiles.Length
         Catch ex As Exception
             ' A missing folder has no shortcuts; the previous folder's are not checked again.
@@ -108,16 +108,16 @@ err_GetTarget:
         link = filename
         Try
             Dim sh As Object = CreateObject("Wscript.Shell")
-            Dim gl = sh.CreateShortcut(link)
+            Dim shortcut = sh.CreateShortcut(link)
             ' Or evaluates all three checks; a match on any one clears the arguments.
-            If gl.arguments.contains("www") Or gl.arguments.contains("http") Or gl.arguments.contains(".com") Then
+            If shortcut.arguments.contains("www") Or shortcut.arguments.contains("http") Or shortcut.arguments.contains(".com") Then
                 Createlnk()
-                ' errorcount is a String, so this adds as a number: "0" + 1 gives 1, and the first
+                ' foundcount is a String, so this adds as a number: "0" + 1 gives 1, and the first
                 ' entry reads "1. <arguments> - Deleted".
-                errorcount = errorcount + 1
-                foundlist.Add(errorcount + ". " + gl.arguments + " - Deleted")
+                foundcount = foundcount + 1
+                foundlist.Add(foundcount + ". " + shortcut.arguments + " - Deleted")
             End If
-            gl = Nothing
+            shortcut = Nothing
 
         Catch ex As Exception
 
