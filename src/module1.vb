@@ -1,7 +1,7 @@
 Option Compare Text
 Option Explicit On
 Module Module1
-    Dim path1 As String
+    Dim browserpath As String
     ''' <summary>
     ''' If SystemDrive is unset, the concatenation treats Nothing as an empty string, and the path
     ''' becomes rooted at the current drive.
@@ -304,16 +304,16 @@ Module Module1
             ' The 64-bit path is tested first, then the x86 one. A browser found in neither gets
             ' no command.
             If My.Computer.FileSystem.FileExists(IEpath) Then
-                ' path1 is one shared module field. Each of the three browser blocks overwrites it
-                ' before use, so the blocks must each assign it first.
-                path1 = IEpath
+                ' browserpath is one shared module field. Each of the three browser blocks overwrites
+                ' it before use, so the blocks must each assign it first.
+                browserpath = IEpath
             ElseIf My.Computer.FileSystem.FileExists(IEpath86) Then
-                path1 = IEpath86
+                browserpath = IEpath86
             Else
                 Exit Try
             End If
             ' An empty value name sets the key's default value, which holds the launch command.
-            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\Iexplore.exe\shell\open\command", "", path1)
+            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\Iexplore.exe\shell\open\command", "", browserpath)
             makecount = makecount + 1
 
         Catch ex As Exception
@@ -321,13 +321,13 @@ Module Module1
         End Try
         Try
             If My.Computer.FileSystem.FileExists(gcpath) Then
-                path1 = gcpath
+                browserpath = gcpath
             ElseIf My.Computer.FileSystem.FileExists(gcpath86) Then
-                path1 = gcpath86
+                browserpath = gcpath86
             Else
                 Exit Try
             End If
-            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\Google Chrome\shell\open\command", "", path1)
+            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\Google Chrome\shell\open\command", "", browserpath)
             makecount = makecount + 1
 
         Catch ex As Exception
@@ -335,13 +335,13 @@ Module Module1
         End Try
         Try
             If My.Computer.FileSystem.FileExists(FFpath) Then
-                path1 = FFpath
+                browserpath = FFpath
             ElseIf My.Computer.FileSystem.FileExists(FFpath86) Then
-                path1 = FFpath86
+                browserpath = FFpath86
             Else
                 Exit Try
             End If
-            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\FIREFOX.EXE\shell\open\command", "", path1)
+            My.Computer.Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Clients\StartMenuInternet\FIREFOX.EXE\shell\open\command", "", browserpath)
             makecount = makecount + 1
 
         Catch ex As Exception
